@@ -1,0 +1,169 @@
+Namespace Win32Interop
+''' <summary>
+''' Friend keeps these declarations inside this assembly. Plain Declare statements marshal String
+''' arguments as ANSI, which matches the A-suffixed entry points below.
+''' </summary>
+Friend Module NativeMethods
+#Region "    Structures"
+    ''' <summary>
+    ''' Field order and Integer widths match the Win32 POINT layout. Reordering or widening these
+    ''' fields breaks every call that takes this structure by reference.
+    ''' </summary>
+    Public Structure Point
+        Dim X As Integer
+        Dim Y As Integer
+    End Structure
+
+    ''' <summary>
+    ''' Matches the Win32 RECT layout. Right and Bottom are exclusive edges, so a box 10 pixels wide
+    ''' starting at Left 0 has Right 10.
+    ''' </summary>
+    Public Structure Rect
+        Dim Left As Integer
+        Dim Top As Integer
+        Dim Right As Integer
+        Dim Bottom As Integer
+    End Structure
+#End Region
+
+#Region "    Constants"
+    Public Const BorderMiddle As Short = 8
+    Public Const BorderLeft As Short = 1
+    Public Const ModeNone As Short = 0
+    Public Const BorderSecond As Short = 2
+    Public Const StateDisabled As Short = 32
+    Public Const ModeDefault As Short = 0
+    Public Const EdgeFlat As Short = 4
+    Public Const FlagTopmost As Short = 2048
+    Public Const FlagDisabled As Short = 1024
+    Public Const EdgeRaised As Short = 16
+    ''' <summary>
+    ''' Declared Integer because 32768 exceeds the Short maximum of 32767; the next two flags are
+    ''' also too large for Short.
+    ''' </summary>
+    Public Const FlagWideEdge As Integer = 32768
+    Public Const FlagNoFrame As Integer = 65536
+    Public Const FlagSolidBorder As Integer = 262144
+    Public Const FlagHidden As Short = 8192
+    ''' <summary>
+    ''' Shares the value 2 with BorderSecond, just as ModeDefault shares 0 with ModeNone. Each
+    ''' constant stands alone, so changing one leaves its twin unchanged.
+    ''' </summary>
+    Public Const BorderSecondary As Short = 2
+    Public Const BorderFirst As Short = 1
+    Public Const BorderFlat As Short = 4
+    Public Const BorderBottom As Short = 8
+    ''' <summary>
+    ''' Equals 1 Or 2 Or 4 Or 8, the four single-bit border values combined.
+    ''' </summary>
+    Public Const BorderAll As Short = 15
+    ''' <summary>
+    ''' Equals 4 Or 8.
+    ''' </summary>
+    Public Const BorderDiagonal As Short = 12
+    Public Const ModeThird As Short = 3
+    Public Const ModeFourth As Short = 4
+    Public Const ModeOne As Short = 1
+    Public Const FlagRaisedInner As Short = 8
+    Public Const FlagSunkenInner As Short = 2
+    Public Const FlagTenth As Short = 10
+    Public Const FlagFifth As Short = 5
+    Public Const OffsetNegativeTwenty As Short = -20
+    Public Const OffsetNegativeSixteen As Short = -16
+    Public Const FlagEighth As Short = 8
+    Public Const CodeOneTwentyEight As Short = &H80
+    Public Const ResultZero As Short = 0
+    Public Const ResultOne As Short = &H1
+    Public Const CodeOneThirtyFour As Short = &H86
+    Public Const MaxByte As Short = &HFF
+    Public Const ValueZeroA As Short = 0
+
+    Public Const ValueZeroB As Short = 0
+    Public Const ValueZeroC As Short = 0
+    Public Const ValueZeroD As Short = 0
+
+    Public Const CodeFortyEight As Short = 48
+    Public Const WidthFourHundred As Short = 400
+    Public Const WidthSevenHundred As Short = 700
+
+    Public Const CodeEightyEight As Short = 88
+    Public Const CodeNinety As Short = 90
+    ''' <summary>
+    ''' This raster operation ANDs source pixels into the destination, while the next one overwrites
+    ''' the destination with the source.
+    ''' </summary>
+    Public Const RasterOpSrcAnd As Integer = &H8800C6
+    Public Const RasterOpSrcCopy As Integer = &HCC0020
+
+    Public Const CodeFourHundredSeventeen As Short = &H1A1
+    Public Const ModeThreeAlt As Short = 3
+    Public Const CountFive As Integer = 5
+#End Region
+
+#Region "    Function declarations"
+    Public Declare Function GetVersion Lib "kernel32" () As Integer
+    Public Declare Function GetWindowRect Lib "user32" (ByVal Hwnd As Integer, ByRef lpRect As Rect) As Integer
+    Public Declare Function SetPixelV Lib "gdi32" (ByVal hdc As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal Color As Integer) As Integer
+    Public Declare Function SetWindowLongA Lib "user32" (ByVal hwnd As Integer, ByVal nIndex As Integer, ByVal dwNewLong As Integer) As Integer
+    Public Declare Function StretchBlt Lib "gdi32" (ByVal hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, _
+                        ByVal hSrcDC As IntPtr, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal nSrcWidth As Integer, ByVal nSrcHeight As Integer, _
+                        ByVal dwRop As Integer) As Boolean
+    Public Declare Function SetStretchBltMode Lib "gdi32" (ByVal hdc As IntPtr, ByVal nStretchMode As Integer) As Integer
+    ''' <summary>
+    ''' lParam is ByRef, so the callee receives the address of the Integer rather than its value.
+    ''' </summary>
+    Public Declare Function SendMessageA Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As Integer) As Integer
+    Public Declare Function SetRect Lib "user32" (ByRef lpRect As Rect, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer) As Integer
+    Public Declare Function DrawStateA Lib "user32" Alias "DrawStateA" (ByVal hdc As IntPtr, ByVal hBrush As IntPtr, ByVal lpDrawProc As Integer, ByVal lParam As Integer, ByVal wParam As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal CX As Integer, ByVal CY As Integer, ByVal fuFlags As Integer) As Boolean
+    Public Declare Function BitBlt Lib "gdi32" (ByVal hDestDC As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hSrcDC As IntPtr, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal dwRop As Integer) As Boolean
+    ''' <summary>
+    ''' The caller owns every bitmap, DC, pen, brush and font created by these functions. Select the
+    ''' previous object back into the DC before freeing with DeleteObject or DeleteDC.
+    ''' </summary>
+    Public Declare Function CreateCompatibleBitmap Lib "gdi32" (ByVal hdc As IntPtr, ByVal nWidth As Integer, ByVal nHeight As Integer) As IntPtr
+    Public Declare Function CreateCompatibleDC Lib "gdi32" (ByVal hdc As IntPtr) As IntPtr
+    Public Declare Function SetBkMode Lib "gdi32" (ByVal hdc As IntPtr, ByVal nBkMode As Integer) As Integer
+    Public Declare Function DrawTextA Lib "user32" Alias "DrawTextA" (ByVal hdc As IntPtr, ByVal lpStr As String, ByVal nCount As Integer, ByRef lpRect As Rect, ByVal wFormat As Integer) As Integer
+    Public Declare Function lstrlenA Lib "kernel32" Alias "lstrlenA" (ByVal lpString As String) As Integer
+    Public Declare Function DrawEdge Lib "user32" (ByVal hdc As IntPtr, ByRef lpRect As Rect, ByVal edge As Integer, ByVal grfFlags As Integer) As Boolean
+    Public Declare Function DrawFocusRect Lib "user32" (ByVal hdc As IntPtr, ByRef lpRect As Rect) As Boolean
+    Public Declare Function FillRect Lib "user32" (ByVal hDC As IntPtr, ByRef lpRect As Rect, ByVal hBrush As Integer) As Integer
+    ''' <summary>
+    ''' Pairs with SetCapture. Mouse input stays routed to the capturing window until this runs.
+    ''' </summary>
+    Public Declare Function ReleaseCapture Lib "user32" () As Boolean
+    Public Declare Function ReleaseDC Lib "user32" (ByVal Hwnd As IntPtr, ByVal hDC As Integer) As Integer
+    Public Declare Function DrawIconEx Lib "user32" (ByVal hdc As IntPtr, ByVal xLeft As Integer, ByVal yTop As Integer, ByVal hIcon As Integer, ByVal cxWidth As Integer, ByVal cyHeight As Integer, ByVal istepIfAniCur As Integer, ByVal hbrFlickerFreeDraw As Integer, ByVal diFlags As Integer) As Boolean
+    ''' <summary>
+    ''' Converts the point in place from screen coordinates to the client coordinates of the given
+    ''' window.
+    ''' </summary>
+    Public Declare Function ScreenToClient Lib "user32" (ByVal Hwnd As IntPtr, ByRef lpPoint As Point) As Boolean
+    Public Declare Function SetParent Lib "user32" (ByVal hWndChild As Integer, ByVal hWndNewParent As Integer) As Integer
+    Public Declare Function CreateFontA Lib "gdi32" Alias "CreateFontA" (ByVal H As Integer, ByVal W As Integer, ByVal E As Integer, ByVal O As Integer, ByVal Wgt As Integer, ByVal I As Integer, ByVal U As Integer, ByVal S As Integer, ByVal C As Integer, ByVal OP As Integer, ByVal CP As Integer, ByVal Q As Integer, ByVal PF As Integer, ByVal F As String) As IntPtr
+    Public Declare Function SetCapture Lib "user32" (ByVal Hwnd As Integer) As Integer
+    Public Declare Function GetCapture Lib "user32" () As Integer
+    Public Declare Function CreatePen Lib "gdi32" (ByVal nPenStyle As Integer, ByVal nWidth As Integer, ByVal crColor As Integer) As IntPtr
+    Public Declare Function GetCursorPos Lib "user32" (ByRef lpPoint As Point) As Boolean
+    Public Declare Function GetClientRect Lib "user32" (ByVal Hwnd As Integer, ByRef lpRect As Rect) As Boolean
+    ''' <summary>
+    ''' lpPoint receives the previous current position.
+    ''' </summary>
+    Public Declare Function MoveToEx Lib "gdi32" (ByVal hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByRef lpPoint As Point) As Boolean
+    Public Declare Function LineTo Lib "gdi32" (ByVal hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer) As Boolean
+    Public Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Boolean
+    Public Declare Function CreateSolidBrush Lib "gdi32" (ByVal crColor As Integer) As IntPtr
+    Public Declare Function Rectangle Lib "gdi32" (ByVal hdc As IntPtr, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Boolean
+    Public Declare Function DeleteDC Lib "gdi32" (ByVal hdc As IntPtr) As Boolean
+    Public Declare Function GetDeviceCaps Lib "gdi32" (ByVal hdc As IntPtr, ByVal nIndex As Integer) As Integer
+    ''' <summary>
+    ''' Stock objects belong to the system and need not be deleted.
+    ''' </summary>
+    Public Declare Function GetStockObject Lib "gdi32" (ByVal nFnObject As Integer) As IntPtr
+    Public Declare Function SelectObject Lib "gdi32" (ByVal hdc As IntPtr, ByVal hObject As IntPtr) As IntPtr
+    Public Declare Function IsAppThemed Lib "UxTheme.dll" () As Boolean
+    Public Declare Function ShellExecuteA Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, lpFile As String, ByVal lpParameters As String, _
+                                           ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Boolean
+#End Region
+End Module
+End Namespace
