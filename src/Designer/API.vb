@@ -119,6 +119,7 @@ Module API
     ''' Or DEFAULT_PITCH = 48.
     ''' </summary>
     Public Const FF_MODERN As Short = 48
+    Public Const FF_SWISS As Short = 32
     'Says that font is not BOLD
     Public Const FW_NORMAL As Short = 400
     ''' <summary>
@@ -151,6 +152,8 @@ Module API
     ''' objects are never passed to DeleteObject.
     ''' </summary>
     Public Const NULL_BRUSH As Short = 5
+    'SetBkMode: text is drawn without filling its background
+    Public Const TRANSPARENT As Short = 1
     'GetSystemMetrics
     Public Const SM_CXVSCROLL As Integer = 2
     ''' <summary>

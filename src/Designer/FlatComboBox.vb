@@ -22,7 +22,7 @@ Public Class FlatComboBox
     ''' <summary>
     ''' The shown text. It does not have to match an item.
     ''' </summary>
-    Private mstrText As String
+    Private mstrText As String = ""
     Private mintBorderColor As Integer
     Private mintFillColor As Integer
     Private mintDarkFillColor As Integer

@@ -1,70 +1,70 @@
 Imports System.Drawing
 
-Namespace Native.GdiInterop
-Friend Module GdiHelpers
-    Public Sub DrawBorderedRectangle(ByVal hdc As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal width As Integer, ByVal heigth As Integer, Optional ByVal color As Integer = 0, Optional ByVal backcolor As Integer = &HFFFFFF, Optional ByVal type1 As Boolean = False, Optional ByVal offset As Integer = 1)
+Namespace Designer
+Friend Module modPublic
+    Public Sub DrawRectangle(ByVal hdc As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal width As Integer, ByVal heigth As Integer, Optional ByVal color As Integer = 0, Optional ByVal backcolor As Integer = &HFFFFFF, Optional ByVal type1 As Boolean = False, Optional ByVal offset As Integer = 1)
         ' Negative sizes draw nothing, but zero still draws.
         If width < 0 Then Return
         If heigth < 0 Then Return
         Dim mypn As IntPtr = _
-            Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.ON90iok7oV(0, offset, color)
-        Dim oldpen As IntPtr = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(hdc, mypn)
+            API.CreatePen(0, offset, color)
+        Dim oldpen As IntPtr = API.SelectObject(hdc, mypn)
         Dim newpen As IntPtr
         If Not type1 Then
-            newpen = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.aEF0h7c3ON(backcolor)
+            newpen = API.CreateSolidBrush(backcolor)
         Else
             ' With type1 set, backcolor is ignored.
-            newpen = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.qPH04MIYLH(5)
+            newpen = API.GetStockObject(5)
         End If
-        Dim oldpen2 As IntPtr = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(hdc, newpen)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.p9H0OkMLCw(hdc, left, top, left + width, top + heigth)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(hdc, oldpen2)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(newpen)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(oldpen2)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(hdc, oldpen)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(mypn)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(oldpen)
+        Dim oldpen2 As IntPtr = API.SelectObject(hdc, newpen)
+        API.Rectangle(hdc, left, top, left + width, top + heigth)
+        API.SelectObject(hdc, oldpen2)
+        API.DeleteObject(newpen)
+        API.DeleteObject(oldpen2)
+        API.SelectObject(hdc, oldpen)
+        API.DeleteObject(mypn)
+        API.DeleteObject(oldpen)
     End Sub
 
-    Public Sub DrawPenLine(ByVal hdc As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal Bottom As Integer, Optional ByVal color As Integer = 0, Optional ByVal offset As Integer = 1, Optional ByVal penStyle As Integer = 0)
-        Dim pn As IntPtr = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.ON90iok7oV(penStyle, offset, color)
-        Dim oldpen As IntPtr = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(hdc, pn)
-        Dim myrec As Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.m7afeYfd0C48PNKWpF
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.Yqk0YSHvN0(hdc, left, top, myrec)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.U3O0G2bEEh(hdc, right, Bottom)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(hdc, oldpen)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(pn)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(oldpen)
+    Public Sub DrawLine(ByVal hdc As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal Bottom As Integer, Optional ByVal color As Integer = 0, Optional ByVal offset As Integer = 1, Optional ByVal penStyle As Integer = 0)
+        Dim pn As IntPtr = API.CreatePen(penStyle, offset, color)
+        Dim oldpen As IntPtr = API.SelectObject(hdc, pn)
+        Dim myrec As API.POINTAPI
+        API.MoveToEx(hdc, left, top, myrec)
+        API.LineTo(hdc, right, Bottom)
+        API.SelectObject(hdc, oldpen)
+        API.DeleteObject(pn)
+        API.DeleteObject(oldpen)
     End Sub
 
     Public Sub DrawBitmapToDeviceContext(ByVal hdc As IntPtr, ByVal X As Long, ByVal Y As Long, ByVal W As Long, ByVal h As Long, ByVal bmp As Bitmap, ByVal R2 As Long)
         Dim HDD As IntPtr
         Dim NewBrush As IntPtr
-        Dim memdc As IntPtr = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.m1V0ZTJ3wQ(hdc)
+        Dim memdc As IntPtr = API.CreateCompatibleDC(hdc)
         ' GetHbitmap makes a new bitmap handle on every call, so HDD belongs to this method.
         HDD = bmp.GetHbitmap()
-        NewBrush = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(memdc, HDD)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.Php0tcRLcF(hdc, X, Y, W, h, memdc, 0, 0, R2)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(memdc, NewBrush)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.xgX0PUw1iQ(memdc)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(HDD)
+        NewBrush = API.SelectObject(memdc, HDD)
+        API.BitBlt(hdc, X, Y, W, h, memdc, 0, 0, R2)
+        API.SelectObject(memdc, NewBrush)
+        API.DeleteDC(memdc)
+        API.DeleteObject(HDD)
     End Sub
-    Public Sub DrawBitmapWithAlphaBlend(ByVal hdc As IntPtr, ByVal X As Long, ByVal Y As Long, ByVal W As Long, ByVal h As Long, ByVal bmp As Bitmap, ByVal X2 As Long, ByVal Y2 As Long, ByVal crW As Long, ByVal crH As Long, ByVal R2 As Long)
+    Public Sub DrawPictureEx(ByVal hdc As IntPtr, ByVal X As Long, ByVal Y As Long, ByVal W As Long, ByVal h As Long, ByVal bmp As Bitmap, ByVal X2 As Long, ByVal Y2 As Long, ByVal crW As Long, ByVal crH As Long, ByVal R2 As Long)
 
         Dim HDD As IntPtr
         Dim NewBrush As IntPtr
         Dim OldBit As Integer
-        Dim memdc As IntPtr = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.m1V0ZTJ3wQ(hdc)
+        Dim memdc As IntPtr = API.CreateCompatibleDC(hdc)
         HDD = bmp.GetHbitmap()
-        NewBrush = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(memdc, HDD)
+        NewBrush = API.SelectObject(memdc, HDD)
         ' The previous value is kept in OldBit and restored after the stretch, so hdc leaves with
         ' the state it came in with.
-        OldBit = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.TxZ0yWEUt5(hdc, 4)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.uEP0VQIuxb(hdc, X, Y, W, h, memdc, X2, Y2, crW, crH, R2)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.TxZ0yWEUt5(hdc, OldBit)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(memdc, NewBrush)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.xgX0PUw1iQ(memdc)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(HDD)
+        OldBit = API.SetStretchBltMode(hdc, 4)
+        API.StretchBlt(hdc, X, Y, W, h, memdc, X2, Y2, crW, crH, R2)
+        API.SetStretchBltMode(hdc, OldBit)
+        API.SelectObject(memdc, NewBrush)
+        API.DeleteDC(memdc)
+        API.DeleteObject(HDD)
     End Sub
 
     Public Function ScaleColorBrightness(ByVal oldcolor As Integer, ByVal perOfcolor As Single) As Integer
@@ -84,20 +84,20 @@ Friend Module GdiHelpers
         Return RGB(red, green, blue)
     End Function
 
-    Public Function ComputeScaledValue(ByVal chieudaicu As Single, ByVal chieudaimoi As Single, ByVal chieudaicot As Single) As Integer
+    Public Function MulDiv(ByVal chieudaicu As Single, ByVal chieudaimoi As Single, ByVal chieudaicot As Single) As Integer
         ' This is a proportional rescale. For example, 200 * 150 / 100 gives 300. If chieudaicot
         ' is 0, the Integer conversion overflows and throws.
         Return (chieudaicu * chieudaimoi) / chieudaicot
     End Function
 
-    Public Function CreateMemoryDeviceContext(ByVal hdc As IntPtr, ByVal W As Integer, ByVal H As Integer, ByRef oldbrush As IntPtr) As IntPtr
+    Public Function CreateMemoryDC(ByVal hdc As IntPtr, ByVal W As Integer, ByVal H As Integer, ByRef oldbrush As IntPtr) As IntPtr
         Dim newbit As IntPtr
-        Dim memdc As IntPtr = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.m1V0ZTJ3wQ(hdc)
-        newbit = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.HFi0jWrbSZ(hdc, W, H)
+        Dim memdc As IntPtr = API.CreateCompatibleDC(hdc)
+        newbit = API.CreateCompatibleBitmap(hdc, W, H)
         ' The caller gets the prior selection in oldbrush so it can swap it back before releasing
         ' memdc.
-        oldbrush = Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.FaC0NcnytQ(memdc, newbit)
-        Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.SsE0gkt1dg(newbit)
+        oldbrush = API.SelectObject(memdc, newbit)
+        API.DeleteObject(newbit)
         Return memdc
     End Function
     Public Function SupportsLayeredWindows() As Boolean
@@ -110,7 +110,7 @@ Friend Module GdiHelpers
                 ' Any exception from the check counts as no support instead of reaching the
                 ' caller.
                 Try
-                    If Ddey4Ky8PjCBv521Ek.g7at0DU5u0ypJLw1RS.Pa10Fb3nHa() Then
+                    If API.IsAppThemed() Then
                         Return True
                     Else
                         Return False
