@@ -3,12 +3,19 @@ Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Drives the forms as a user does: mouse events through the controls' own handlers, and modal
-''' windows answered from inside their message loop.
+''' Drives the forms as a user does: events through the controls' own handlers, and modal windows
+''' answered from inside their message loop.
 ''' </summary>
 Friend Module Ui
-    Public Sub Mouse(ByVal control As Control, ByVal method As String, ByVal x As Integer, ByVal y As Integer, Optional ByVal button As MouseButtons = MouseButtons.Left)
-        GetType(Control).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {New MouseEventArgs(button, 1, x, y, 0)})
+    ''' <summary>
+    ''' Raises a control's event through its protected On method, as the window system does.
+    ''' </summary>
+    Public Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        control.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(control, {e})
+    End Sub
+
+    Public Sub Mouse(ByVal control As Control, ByVal method As String, ByVal x As Integer, ByVal y As Integer, Optional ByVal button As MouseButtons = MouseButtons.Left, Optional ByVal delta As Integer = 0)
+        Raise(control, method, New MouseEventArgs(button, 1, x, y, delta))
     End Sub
 
     ''' <summary>
@@ -21,19 +28,30 @@ Friend Module Ui
 
     ''' <summary>
     ''' Runs action once on the first shown form whose class has this name, from within the modal
-    ''' loop that shows it.
+    ''' loop that shows it; with no action the form is closed.
     ''' </summary>
-    Public Sub WhenShown(ByVal typeName As String, ByVal action As Action(Of Form))
+    Public Sub WhenShown(ByVal typeName As String, Optional ByVal action As Action(Of Form) = Nothing)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
                                        If f.GetType().Name = typeName AndAlso f.Visible Then
                                            timer.Dispose()
-                                           action(f)
+                                           If action Is Nothing Then f.Close() Else action(f)
                                            Exit For
                                        End If
                                    Next
                                End Sub
         timer.Start()
     End Sub
+
+    ''' <summary>
+    ''' A new picture file of the given size.
+    ''' </summary>
+    Public Function NewPicture(ByVal width As Integer, ByVal height As Integer) As String
+        Dim path As String = IO.Path.GetTempFileName() & ".png"
+        Using bmp As New Bitmap(width, height)
+            bmp.Save(path, Imaging.ImageFormat.Png)
+        End Using
+        Return path
+    End Function
 End Module
