@@ -4,18 +4,7 @@ Imports FlexCell
 ''' One test a job of the main window, through frmMain as the program makes it.
 ''' </summary>
 Public Class MainWindowTests
-    Implements IDisposable
-
-    Private ReadOnly main As New frmMain
-
-    Public Sub New()
-        main.Show()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        main.Dispose()
-    End Sub
+    Inherits OnMainWindow
 
     ''' <summary>
     ''' The toolbar's buttons, 24 wide from x 6, the splitter 5 wide: 列属性, 图片, splitter, 批注.

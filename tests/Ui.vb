@@ -28,9 +28,10 @@ Friend Module Ui
 
     ''' <summary>
     ''' Runs action once on the first shown form whose class has this name, from within the modal
-    ''' loop that shows it; with no action the form is closed.
+    ''' loop that shows it; with no action the form is closed. Dispose the timer it returns to stop
+    ''' waiting.
     ''' </summary>
-    Public Sub WhenShown(ByVal typeName As String, Optional ByVal action As Action(Of Form) = Nothing)
+    Public Function WhenShown(ByVal typeName As String, Optional ByVal action As Action(Of Form) = Nothing) As Timer
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
@@ -42,7 +43,8 @@ Friend Module Ui
                                    Next
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ''' <summary>
     ''' A new picture file of the given size.
@@ -55,3 +57,21 @@ Friend Module Ui
         Return path
     End Function
 End Module
+
+''' <summary>
+''' Tests on the main window as the program makes it, shown.
+''' </summary>
+Public MustInherit Class OnMainWindow
+    Implements IDisposable
+
+    Protected ReadOnly main As New frmMain
+
+    Public Sub New()
+        main.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        main.Dispose()
+    End Sub
+End Class
