@@ -36,26 +36,17 @@ Public Class MainWindowTests
         Ui.Mouse(combo.ListBox1, "OnMouseUp", 10, row * 12 + 6)
     End Sub
 
-    <Fact>
-    Public Sub ColumnButtonOpensFrmColumnOnTheGrid()
-        Dim shown As frmColumn = Nothing
-        Ui.WhenShown("frmColumn", Sub(f)
-                                      shown = f
-                                      f.Close()
-                                  End Sub)
-        ClickToolbar(0)
-        Assert.Same(main.Grid1, shown.Grid)
-    End Sub
-
-    <Fact>
-    Public Sub ImagesButtonOpensFrmImagesOnTheGrid()
-        Dim shown As frmImages = Nothing
-        Ui.WhenShown("frmImages", Sub(f)
-                                      shown = f
-                                      f.Close()
-                                  End Sub)
-        ClickToolbar(1)
-        Assert.Same(main.Grid1, shown.Grid)
+    <Theory>
+    <InlineData(0, "frmColumn")>
+    <InlineData(1, "frmImages")>
+    Public Sub ButtonOpensItsDialogOnTheGrid(ByVal index As Integer, ByVal dialog As String)
+        Dim grid As Object = Nothing
+        Ui.WhenShown(dialog, Sub(f)
+                                 grid = CObj(f).Grid
+                                 f.Close()
+                             End Sub)
+        ClickToolbar(index)
+        Assert.Same(main.Grid1, grid)
     End Sub
 
     <Fact>

@@ -33,14 +33,23 @@ Friend Module Ui
     ''' </summary>
     Public Function WhenShown(ByVal typeName As String, Optional ByVal action As Action(Of Form) = Nothing) As Timer
         Dim timer As New Timer With {.Interval = 50}
+        Dim ticks As Integer
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
                                        If f.GetType().Name = typeName AndAlso f.Visible Then
                                            timer.Dispose()
                                            If action Is Nothing Then f.Close() Else action(f)
-                                           Exit For
+                                           Return
                                        End If
                                    Next
+                                   ' After two seconds another modal window would hold the test: it is closed.
+                                   ticks += 1
+                                   If ticks = 40 Then
+                                       timer.Dispose()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                           f.Close()
+                                       Next
+                                   End If
                                End Sub
         timer.Start()
         Return timer
