@@ -75,25 +75,40 @@ Public Class ColumnDialogTests
         Assert.True(frm.IsDisposed)
     End Sub
 
+    ''' <summary>
+    ''' Shown as the main window shows it: after the message the dialog stays open for the
+    ''' correction, and then takes it.
+    ''' </summary>
     <Theory>
     <InlineData("八", "0")>
     <InlineData("32768", "0")>
     <InlineData("8", "二")>
     <InlineData("8", "7")>
-    Public Sub BadLengthsShowAnErrorAndLeaveTheColumnAsItWas(ByVal maxLength As String, ByVal decimals As String)
-        Dim shown As Boolean
-        Open()
-        frm.txtName.Text = "qty"
-        frm.txtMaxLength.Text = maxLength
-        frm.txtDecimalLength.Text = decimals
-        Ui.WhenShown("MessageBoxForm", Sub(f)
-                                           shown = True
-                                           f.Close()
-                                       End Sub)
-        frm.cmdOK.PerformClick()
+    Public Sub BadLengthsShowAnErrorAndLeaveTheDialogOpenForTheCorrection(ByVal maxLength As String, ByVal decimals As String)
+        Dim shown As Boolean, openAfter As Boolean, nameAfter As String = Nothing
+        Ui.WhenShown("frmColumn", Sub(f)
+                                      frm.txtName.Text = "qty"
+                                      frm.txtMaxLength.Text = maxLength
+                                      frm.txtDecimalLength.Text = decimals
+                                      Ui.WhenShown("MessageBoxForm", Sub(m)
+                                                                         shown = True
+                                                                         m.Close()
+                                                                     End Sub)
+                                      frm.cmdOK.PerformClick()
+                                      Ui.WhenShown("frmColumn", Sub(f2)
+                                                                    openAfter = True
+                                                                    nameAfter = grid.Column(1).Name
+                                                                    frm.txtMaxLength.Text = "20"
+                                                                    frm.txtDecimalLength.Text = "2"
+                                                                    frm.cmdOK.PerformClick()
+                                                                End Sub)
+                                  End Sub)
+        Dim result As DialogResult = frm.ShowDialog()
         Assert.True(shown)
-        Assert.Equal("", grid.Column(1).Name)
-        Assert.Equal(0, grid.Column(1).MaxLength)
+        Assert.True(openAfter)
+        Assert.Equal("", nameAfter)
+        Assert.Equal(DialogResult.OK, result)
+        Assert.Equal({20, 2}, {grid.Column(1).MaxLength, grid.Column(1).DecimalLength})
     End Sub
 
     ''' <summary>

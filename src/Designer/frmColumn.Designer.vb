@@ -86,7 +86,6 @@ Partial Class frmColumn
         '
         'cmdOK
         '
-        Me.cmdOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cmdOK.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdOK.Location = New System.Drawing.Point(105, 337)
         Me.cmdOK.Name = "cmdOK"

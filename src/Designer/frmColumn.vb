@@ -159,7 +159,7 @@ Public Class frmColumn
 		Dim i As Integer
 		Dim arr
 		' All input is checked before the grid is touched, so any rejection leaves the column
-		' unchanged.
+		' unchanged, and the dialog open for the correction: only a passing OK sets DialogResult.
 		If Not (IsNumeric(txtMaxLength.Text)) Then
 			MsgBox("最大字符数只能输入数字。", MsgBoxStyle.Critical, "错误")
 			Exit Sub
@@ -206,6 +206,7 @@ Public Class frmColumn
 		End If
 		mGrid.AutoRedraw = True
 		mGrid.Refresh()
+		DialogResult = DialogResult.OK
 		Me.Close()
 	End Sub
 End Class

@@ -1,6 +1,7 @@
 ' Stand-in for the grid library (namespace FlexCell): a grid control written for this designer from
 ' what it calls. It keeps cells, columns, images and the selection, paints them with System.Drawing,
-' and selects with the mouse; it has no editing, file format or printing.
+' selects with the mouse, and takes typed text into the active cell (Backspace takes the last
+' character off); it has no editor box, file format or printing.
 Namespace FlexCell
     Public Class Grid
         Inherits Control
@@ -115,6 +116,17 @@ Namespace FlexCell
             End If
         End Sub
 
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            MyBase.OnKeyPress(e)
+            Dim text As String = ActiveCell.Text
+            If e.KeyChar = ControlChars.Back Then
+                If text <> "" Then ActiveCell.Text = text.Remove(text.Length - 1)
+            ElseIf Not Char.IsControl(e.KeyChar) Then
+                ActiveCell.Text = text & e.KeyChar
+            End If
+            Invalidate()
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             If Not AutoRedraw Then Return
             Dim g As Graphics = e.Graphics
@@ -128,7 +140,9 @@ Namespace FlexCell
                         g.FillRectangle(SystemBrushes.Control, rc)
                         g.DrawRectangle(SystemPens.ControlDark, rc.X, rc.Y, rc.Width - 1, rc.Height - 1)
                         Dim caption As String = If(col = 0, If(row = 0, "", CStr(row)), If(found Is Nothing, "", found.Text))
-                        TextRenderer.DrawText(g, caption, Font, rc, SystemColors.ControlText, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+                        Using format As StringFormat = Placing(If(found Is Nothing, AlignmentEnum.GeneralGeneral, found.Alignment), StringAlignment.Center)
+                            g.DrawString(caption, Font, SystemBrushes.ControlText, rc, format)
+                        End Using
                     Else
                         g.FillRectangle(SystemBrushes.Window, rc)
                         g.DrawRectangle(Pens.Gainsboro, rc.X, rc.Y, rc.Width - 1, rc.Height - 1)
@@ -166,11 +180,7 @@ Namespace FlexCell
                 End If
                 g.ResetClip()
             End If
-            ' BestFit is past the sixteen combinations and draws its text as GeneralGeneral.
-            Dim placing As Integer = If(align = AlignmentEnum.BestFit, 0, CInt(align))
-            Using format As New StringFormat(), font As New Font(c.FontName, c.FontSize), brush As New SolidBrush(c.ForeColor)
-                format.Alignment = {StringAlignment.Near, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(placing \ 4)
-                format.LineAlignment = {StringAlignment.Center, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(placing Mod 4)
+            Using format As StringFormat = Placing(align, StringAlignment.Near), font As New Font(c.FontName, c.FontSize), brush As New SolidBrush(c.ForeColor)
                 g.DrawString(c.Text, font, brush, rc, format)
             End Using
             Dim ends(,) As Point = {{rc.Location, New Point(rc.Left, rc.Bottom - 1)}, {rc.Location, New Point(rc.Right - 1, rc.Top)},
@@ -187,5 +197,16 @@ Namespace FlexCell
                 g.FillPolygon(Brushes.Red, {New Point(rc.Right - 6, rc.Top), New Point(rc.Right, rc.Top), New Point(rc.Right, rc.Top + 6)})
             End If
         End Sub
+
+        ''' <summary>
+        ''' Where text of this alignment is drawn; a General side takes the given place.
+        ''' </summary>
+        Private Shared Function Placing(ByVal align As AlignmentEnum, ByVal general As StringAlignment) As StringFormat
+            ' BestFit is past the sixteen combinations and draws its text as GeneralGeneral.
+            Dim value As Integer = If(align = AlignmentEnum.BestFit, 0, CInt(align))
+            Return New StringFormat With {
+                .Alignment = {general, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(value \ 4),
+                .LineAlignment = {StringAlignment.Center, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(value Mod 4)}
+        End Function
     End Class
 End Namespace
