@@ -50,6 +50,19 @@ Public Class ControlTests
         Assert.False(palette.Visible)
     End Sub
 
+    ''' <summary>
+    ''' Painted through the Win32 stand-in: the current colour's bar under the icon.
+    ''' </summary>
+    <Fact>
+    Public Sub ColorButtonShowsItsColourUnderItsIcon()
+        main.cmdForeColor.Value = &HFF0000
+        Using bmp As New Bitmap(35, 22)
+            main.cmdForeColor.DrawToBitmap(bmp, New Rectangle(0, 0, 35, 22))
+            Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(10, 16).ToArgb())
+            Assert.NotEqual(Color.Blue.ToArgb(), bmp.GetPixel(10, 19).ToArgb())
+        End Using
+    End Sub
+
     <Theory>
     <InlineData("BE", 1)>
     <InlineData("zz", 0)>
