@@ -176,7 +176,7 @@ void *CreatePen(int style, int width, int color) {
 
 void *CreateSolidBrush(int color) {
     GpBrush *brush;
-    return GdipCreateSolidFill(argb(color), &brush) ? NULL : new_object(BRUSH, brush, argb(color));
+    return GdipCreateSolidFill(argb(color), &brush) ? NULL : new_object(BRUSH, brush, 0);
 }
 
 void *CreateCompatibleBitmap(void *hdc, int width, int height) {
