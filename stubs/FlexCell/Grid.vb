@@ -100,6 +100,7 @@ Namespace FlexCell
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
+            Focus()
             Dim inside As Boolean = e.X >= HeaderWidth AndAlso e.X < HeaderWidth + (mCols - 1) * ColWidth AndAlso e.Y >= RowHeight AndAlso e.Y < mRows * RowHeight
             If e.Button = MouseButtons.Left AndAlso inside Then
                 mActive = CellAt(e.X, e.Y)
