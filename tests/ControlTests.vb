@@ -63,6 +63,20 @@ Public Class ControlTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Each face and drop-down is drawn on a memory DC's own bitmap, which goes with the DC.
+    ''' </summary>
+    <Fact>
+    Public Sub PaintingLeavesNoGdiObjectBehind()
+        For Each c As Control In {main.cmdBackColor, main.cmdBackColor.PictureBox1, main.cmdBorder, main.cmdBorder.PictureBox1, main.Toolbar1, main.cboFontName}
+            Dim before As Integer = Ui.GdiObjects()
+            Using bmp As New Bitmap(c.Width, c.Height)
+                c.DrawToBitmap(bmp, New Rectangle(0, 0, c.Width, c.Height))
+            End Using
+            Assert.True(before = Ui.GdiObjects(), c.Name)
+        Next
+    End Sub
+
     <Theory>
     <InlineData("BE", 1)>
     <InlineData("zz", 0)>

@@ -36,6 +36,14 @@ Public Class ImagesDialogTests
     End Sub
 
     <Fact>
+    Public Sub PaintingLeavesNoGdiObjectBehind()
+        Open(2)
+        Dim before As Integer = Ui.GdiObjects()
+        frm.PictureBox1.Refresh()
+        Assert.Equal(before, Ui.GdiObjects())
+    End Sub
+
+    <Fact>
     Public Sub AClickBetweenImagesSelectsNothingAndRemoveThenRemovesNothing()
         Dim shown As Boolean
         Open(3)

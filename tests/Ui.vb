@@ -55,6 +55,15 @@ Friend Module Ui
         Return timer
     End Function
 
+    Private Declare Function GetGuiResources Lib "user32" (ByVal process As IntPtr, ByVal flags As Integer) As Integer
+
+    ''' <summary>
+    ''' The GDI objects this process holds (GR_GDIOBJECTS).
+    ''' </summary>
+    Public Function GdiObjects() As Integer
+        Return GetGuiResources(Diagnostics.Process.GetCurrentProcess().Handle, 0)
+    End Function
+
     ''' <summary>
     ''' A new picture file of the given size.
     ''' </summary>

@@ -93,8 +93,8 @@ Public Class BorderButton
         DrawPictureEx(lngTempDC, 4, 4, 13, 13, mbmpBorder, lngXOffset * 13, lngYOffset * 13, 13, 13, 8913094)
         DrawPictureEx(lngTempDC, 26, 10, 5, 3, mbmpArrow, 0, 0, 5, 3, 8913094)
         BitBlt(lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
-        ' Put the returned object back before DeleteDC.
-        SelectObject(lngTempDC, lngTempBmp)
+        ' Put the returned object back before DeleteDC, and delete the bitmap it replaces.
+        DeleteObject(SelectObject(lngTempDC, lngTempBmp))
         DeleteDC(lngTempDC)
         e.Graphics.ReleaseHdc(lngDC)
     End Sub
@@ -237,7 +237,7 @@ Public Class BorderButton
         SetRect(R, 0, 0, PictureBox1.Width, PictureBox1.Height)
         DrawEdge(lngTempDC, R, 5, 15)
         BitBlt(lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
-        SelectObject(lngTempDC, lngTempBmp)
+        DeleteObject(SelectObject(lngTempDC, lngTempBmp))
         DeleteDC(lngTempDC)
         e.Graphics.ReleaseHdc(lngDC)
     End Sub

@@ -151,7 +151,7 @@ Public Class ColorButton
             BitBlt(intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, &HCC0020)
 
             ' 删除缓冲画布
-            SelectObject(intCDC, intOldBitmap)
+            DeleteObject(SelectObject(intCDC, intOldBitmap))
             DeleteDC(intCDC)
             e.Graphics.ReleaseHdc(intMem)
 
@@ -328,7 +328,6 @@ Public Class ColorButton
 
         SelectObject(intCDC, hFontOld)
         DeleteObject(hFont)
-        DeleteObject(hFontOld)
 
         ' 绘制调色板
         For intYIndex = 0 To 4
@@ -364,7 +363,7 @@ Public Class ColorButton
         BitBlt(intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, &HCC0020)
 
         ' 删除缓冲画布
-        SelectObject(intCDC, intOldBitmap)
+        DeleteObject(SelectObject(intCDC, intOldBitmap))
         DeleteDC(intCDC)
         e.Graphics.ReleaseHdc(intMem)
     End Sub

@@ -465,7 +465,6 @@ Public Class FlatComboBox
         ' be deleted while selected into a DC.
         API.SelectObject(lhdcMemDC, hFontPrev)
         API.DeleteObject(hFont)
-        API.DeleteObject(hFontPrev)
 
         '// draw arrow picture
         modPublic.DrawPictureEx(lhdcMemDC, ClientRectangle.Width - 10, 8, 5, 3,
@@ -476,7 +475,7 @@ Public Class FlatComboBox
           lhdcMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
 
         '=// delete memory dc
-        API.SelectObject(lhdcMemDC, lhBmpPrev)
+        API.DeleteObject(API.SelectObject(lhdcMemDC, lhBmpPrev))
         API.DeleteDC(lhdcMemDC)
 
         '=// release form dc

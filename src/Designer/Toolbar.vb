@@ -145,7 +145,7 @@ Public Class Toolbar
           hdcMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
 
         '=// Delete Memory DC
-        API.SelectObject(hdcMemDC, hBmpPrev)
+        API.DeleteObject(API.SelectObject(hdcMemDC, hBmpPrev))
         API.DeleteDC(hdcMemDC)
 
         '=// dispose form dc

@@ -160,7 +160,7 @@ Public Class frmImages
         ' 将内存DC的图片复制到目标DC
         BitBlt(hDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, hMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, &HCC0020)
         ' 释放内存资源
-        SelectObject(hMemDC, hMemOldBmp)
+        DeleteObject(SelectObject(hMemDC, hMemOldBmp))
         DeleteDC(hMemDC)
         e.Graphics.ReleaseHdc(hDC)
     End Sub

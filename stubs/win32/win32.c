@@ -66,7 +66,7 @@ typedef struct {
     void *gp;
     unsigned color;
     void *bitmap, *pen, *brush, *font;
-    int bitmap_deleted, x, y, stretch_mode;
+    int x, y, stretch_mode;
 } Object;
 
 #define FIRST_HANDLE 0x100
@@ -106,12 +106,6 @@ static void free_object(Object *o) {
 
 /* A bitmap handle is an own bitmap or a GetHbitmap image. */
 static GpImage *image_of(void *bitmap) { Object *o = own(bitmap, BITMAP); return o ? o->gp : bitmap; }
-
-static void free_bitmap(void *bitmap) {
-    Object *o = own(bitmap, BITMAP);
-    if (!o) GdipDisposeImage(bitmap);
-    else if (!o->stock) free_object(o);
-}
 
 /* A Windows COLORREF (0x00BBGGRR) as an opaque GDI+ colour. */
 static unsigned argb(int color) {
@@ -217,7 +211,7 @@ void *CreateCompatibleDC(void *hdc) {
 }
 
 /* Selects a pen, brush, font or bitmap (an own one or a GetHbitmap image) and returns the previous
- * one of its kind. A bitmap deleted while selected is freed once it is deselected. */
+ * one of its kind. */
 void *SelectObject(void *hdc, void *object) {
     Object *dc = own(hdc, DC), *o = own(object, FREE);
     void *previous = NULL;
@@ -231,26 +225,20 @@ void *SelectObject(void *hdc, void *object) {
         if (object == previous) break;
         if (dc->gp) GdipDeleteGraphics(dc->gp);
         dc->gp = NULL;
-        if (dc->bitmap_deleted) free_bitmap(previous);
         dc->bitmap = object;
-        dc->bitmap_deleted = 0;
     }
     return previous;
 }
 
-/* As on Windows, an object still selected into a DC is not deleted, nor is a stock object; a
- * selected bitmap is freed when it is deselected or its DC is deleted. */
+/* As on Windows, an object still selected into a DC is not deleted, nor is a stock object. */
 int DeleteObject(void *object) {
     Object *o = own(object, FREE);
     int i;
     if (!object || (o && (o->stock || o->kind == DC))) return o && o->stock;
     for (i = 0; i < HANDLES; i++) {
         if (objects[i].kind != DC) continue;
-        if (objects[i].bitmap == object) {
-            objects[i].bitmap_deleted = 1;
-            return 0;
-        }
-        if (objects[i].pen == object || objects[i].brush == object || objects[i].font == object) return 0;
+        if (objects[i].bitmap == object || objects[i].pen == object || objects[i].brush == object ||
+            objects[i].font == object) return 0;
     }
     if (o) free_object(o);
     else GdipDisposeImage(object);
@@ -259,14 +247,16 @@ int DeleteObject(void *object) {
 
 int DeleteDC(void *hdc) {
     Object *dc = own(hdc, DC);
-    void *bitmap;
-    int deleted;
     if (!dc) return 0;
-    bitmap = dc->bitmap;
-    deleted = dc->bitmap_deleted;
     free_object(dc);
-    if (deleted) free_bitmap(bitmap);
     return 1;
+}
+
+/* With flags 0 (GR_GDIOBJECTS), the GDI objects in use: this library's own, stock ones aside. */
+int GetGuiResources(void *process, int flags) {
+    int i, count = 0;
+    for (i = 0; i < HANDLES; i++) count += objects[i].kind != FREE && !objects[i].stock;
+    return flags ? 0 : count;
 }
 
 /* Fills with the brush and outlines with the pen; right and bottom are exclusive. */

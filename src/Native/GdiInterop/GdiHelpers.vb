@@ -20,10 +20,8 @@ Friend Module modPublic
         API.Rectangle(hdc, left, top, left + width, top + heigth)
         API.SelectObject(hdc, oldpen2)
         API.DeleteObject(newpen)
-        API.DeleteObject(oldpen2)
         API.SelectObject(hdc, oldpen)
         API.DeleteObject(mypn)
-        API.DeleteObject(oldpen)
     End Sub
 
     Public Sub DrawLine(ByVal hdc As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal Bottom As Integer, Optional ByVal color As Integer = 0, Optional ByVal offset As Integer = 1, Optional ByVal penStyle As Integer = 0)
@@ -34,7 +32,6 @@ Friend Module modPublic
         API.LineTo(hdc, right, Bottom)
         API.SelectObject(hdc, oldpen)
         API.DeleteObject(pn)
-        API.DeleteObject(oldpen)
     End Sub
 
     Public Sub DrawBitmapToDeviceContext(ByVal hdc As IntPtr, ByVal X As Long, ByVal Y As Long, ByVal W As Long, ByVal h As Long, ByVal bmp As Bitmap, ByVal R2 As Long)
@@ -95,9 +92,8 @@ Friend Module modPublic
         Dim memdc As IntPtr = API.CreateCompatibleDC(hdc)
         newbit = API.CreateCompatibleBitmap(hdc, W, H)
         ' The caller gets the prior selection in oldbrush so it can swap it back before releasing
-        ' memdc.
+        ' memdc, and deletes the bitmap that SelectObject then returns.
         oldbrush = API.SelectObject(memdc, newbit)
-        API.DeleteObject(newbit)
         Return memdc
     End Function
     Public Function SupportsLayeredWindows() As Boolean
