@@ -268,8 +268,10 @@ Public Class BorderButton
         End If
         If rcButton.Bottom < Screen.PrimaryScreen.Bounds.Height - PicHeight Then
             lngYPos = rcButton.Bottom
-            PictureBox1.SetBounds(lngXPos, lngYPos, PicWidth, PicHeight)
+        Else
+            lngYPos = rcButton.Top - PicHeight
         End If
+        PictureBox1.SetBounds(lngXPos, lngYPos, PicWidth, PicHeight)
         PictureBox1.Visible = True
         SetCapture(PictureBox1.Handle.ToInt32)
     End Sub
