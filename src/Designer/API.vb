@@ -324,7 +324,7 @@ Module API
                                                        ByVal lpFile As String, _
                                                        ByVal lpParameters As String, _
                                                        ByVal lpDirectory As String, _
-                                                       ByVal nShowCmd As Integer) As Boolean
+                                                       ByVal nShowCmd As Integer) As IntPtr
     Public Declare Ansi Function StretchBlt Lib "gdi32" (ByVal hdc As IntPtr, _
                                                        ByVal X As Integer, _
                                                        ByVal Y As Integer, _

@@ -163,7 +163,7 @@ Friend Module NativeMethods
     Public Declare Function SelectObject Lib "gdi32" (ByVal hdc As IntPtr, ByVal hObject As IntPtr) As IntPtr
     Public Declare Function IsAppThemed Lib "UxTheme.dll" () As Boolean
     Public Declare Function ShellExecuteA Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, lpFile As String, ByVal lpParameters As String, _
-                                           ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Boolean
+                                           ByVal lpDirectory As String, ByVal nShowCmd As Integer) As IntPtr
 #End Region
 End Module
 End Namespace
