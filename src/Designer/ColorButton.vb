@@ -375,6 +375,7 @@ Public Class ColorButton
         ' The selection is cleared so the palette opens with no frame.
         mintXIndex = -1                         '恢复原始状态
         mintYIndex = -1
+        mblnCustomColor = False
 
         '使子窗体Top级别化
         SetWindowLong(PictureBox1.Handle.ToInt32(), -20, &H80 Or &H8)
@@ -448,6 +449,7 @@ Public Class ColorButton
         End Get
         Set(ByVal Value As Integer)
             mintColor = Value
+            Invalidate()
         End Set
     End Property
 

@@ -79,6 +79,10 @@ Public Class FlatComboBox
             '// hide ListBox
             ListBox1.Visible = False
 
+            '// returen to normal status
+            mintStatus = 0
+            Invalidate()
+
             '// save button status
             Application.DoEvents()
 
@@ -180,7 +184,7 @@ Public Class FlatComboBox
             API.ReleaseCapture()
 
             '=// get selected text
-            mstrText = ListBox1.SelectedItem
+            mstrText = Convert.ToString(ListBox1.SelectedItem)
 
             '// save button status
             Application.DoEvents()
@@ -322,7 +326,7 @@ Public Class FlatComboBox
 
             '// select first item only when don't have one with same text
             If Not lblnFound Then
-                If ListBox1.Items.Count > 1 Then
+                If ListBox1.Items.Count > 0 Then
 
                     ListBox1.SelectedIndex = 0
 

@@ -146,7 +146,7 @@ Public Class frmColumn
 		End Select
 	End Sub
 	Private Sub cboMask_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboMask.SelectedIndexChanged
-		If cboMask.SelectedIndex = 6 Then
+		If cboMask.SelectedIndex = 6 And cboMask.Enabled Then
 			txtDecimalLength.Enabled = True
 		Else
 			txtDecimalLength.Enabled = False
