@@ -27,6 +27,14 @@ Public Class ControlTests
         Assert.False(picker.Visible)
     End Sub
 
+    <Fact>
+    Public Sub BorderPickerOpensAboveAButtonAtTheFootOfTheScreen()
+        main.Top = Screen.PrimaryScreen.Bounds.Height - 60
+        Application.DoEvents()
+        Ui.Click(main.cmdBorder, 30, 10)
+        Assert.Equal(main.cmdBorder.RectangleToScreen(main.cmdBorder.ClientRectangle).Top, main.cmdBorder.PictureBox1.Bottom)
+    End Sub
+
     ''' <summary>
     ''' The palette's 12-pixel cells sit at a pitch of 18 from (8, 32), in 8 columns and 5 rows.
     ''' </summary>
