@@ -9,17 +9,17 @@ Friend Module modPublic
         Dim mypn As IntPtr = _
             API.CreatePen(0, offset, color)
         Dim oldpen As IntPtr = API.SelectObject(hdc, mypn)
-        Dim newpen As IntPtr
+        Dim newbrush As IntPtr
         If Not type1 Then
-            newpen = API.CreateSolidBrush(backcolor)
+            newbrush = API.CreateSolidBrush(backcolor)
         Else
             ' With type1 set, backcolor is ignored.
-            newpen = API.GetStockObject(5)
+            newbrush = API.GetStockObject(API.NULL_BRUSH)
         End If
-        Dim oldpen2 As IntPtr = API.SelectObject(hdc, newpen)
+        Dim oldbrush As IntPtr = API.SelectObject(hdc, newbrush)
         API.Rectangle(hdc, left, top, left + width, top + heigth)
-        API.SelectObject(hdc, oldpen2)
-        API.DeleteObject(newpen)
+        API.SelectObject(hdc, oldbrush)
+        API.DeleteObject(newbrush)
         API.SelectObject(hdc, oldpen)
         API.DeleteObject(mypn)
     End Sub
@@ -27,41 +27,41 @@ Friend Module modPublic
     Public Sub DrawLine(ByVal hdc As IntPtr, ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal Bottom As Integer, Optional ByVal color As Integer = 0, Optional ByVal offset As Integer = 1, Optional ByVal penStyle As Integer = 0)
         Dim pn As IntPtr = API.CreatePen(penStyle, offset, color)
         Dim oldpen As IntPtr = API.SelectObject(hdc, pn)
-        Dim myrec As API.POINTAPI
-        API.MoveToEx(hdc, left, top, myrec)
+        Dim oldpoint As API.POINTAPI
+        API.MoveToEx(hdc, left, top, oldpoint)
         API.LineTo(hdc, right, Bottom)
         API.SelectObject(hdc, oldpen)
         API.DeleteObject(pn)
     End Sub
 
     Public Sub DrawBitmapToDeviceContext(ByVal hdc As IntPtr, ByVal X As Long, ByVal Y As Long, ByVal W As Long, ByVal h As Long, ByVal bmp As Bitmap, ByVal R2 As Long)
-        Dim HDD As IntPtr
-        Dim NewBrush As IntPtr
+        Dim hBitmap As IntPtr
+        Dim OldBitmap As IntPtr
         Dim memdc As IntPtr = API.CreateCompatibleDC(hdc)
-        ' GetHbitmap makes a new bitmap handle on every call, so HDD belongs to this method.
-        HDD = bmp.GetHbitmap()
-        NewBrush = API.SelectObject(memdc, HDD)
+        ' GetHbitmap makes a new bitmap handle on every call, so hBitmap belongs to this method.
+        hBitmap = bmp.GetHbitmap()
+        OldBitmap = API.SelectObject(memdc, hBitmap)
         API.BitBlt(hdc, X, Y, W, h, memdc, 0, 0, R2)
-        API.SelectObject(memdc, NewBrush)
+        API.SelectObject(memdc, OldBitmap)
         API.DeleteDC(memdc)
-        API.DeleteObject(HDD)
+        API.DeleteObject(hBitmap)
     End Sub
     Public Sub DrawPictureEx(ByVal hdc As IntPtr, ByVal X As Long, ByVal Y As Long, ByVal W As Long, ByVal h As Long, ByVal bmp As Bitmap, ByVal X2 As Long, ByVal Y2 As Long, ByVal crW As Long, ByVal crH As Long, ByVal R2 As Long)
 
-        Dim HDD As IntPtr
-        Dim NewBrush As IntPtr
-        Dim OldBit As Integer
+        Dim hBitmap As IntPtr
+        Dim OldBitmap As IntPtr
+        Dim OldMode As Integer
         Dim memdc As IntPtr = API.CreateCompatibleDC(hdc)
-        HDD = bmp.GetHbitmap()
-        NewBrush = API.SelectObject(memdc, HDD)
-        ' The previous value is kept in OldBit and restored after the stretch, so hdc leaves with
+        hBitmap = bmp.GetHbitmap()
+        OldBitmap = API.SelectObject(memdc, hBitmap)
+        ' The previous value is kept in OldMode and restored after the stretch, so hdc leaves with
         ' the state it came in with.
-        OldBit = API.SetStretchBltMode(hdc, 4)
+        OldMode = API.SetStretchBltMode(hdc, 4)
         API.StretchBlt(hdc, X, Y, W, h, memdc, X2, Y2, crW, crH, R2)
-        API.SetStretchBltMode(hdc, OldBit)
-        API.SelectObject(memdc, NewBrush)
+        API.SetStretchBltMode(hdc, OldMode)
+        API.SelectObject(memdc, OldBitmap)
         API.DeleteDC(memdc)
-        API.DeleteObject(HDD)
+        API.DeleteObject(hBitmap)
     End Sub
 
     Public Function ScaleColorBrightness(ByVal oldcolor As Integer, ByVal perOfcolor As Single) As Integer
@@ -87,13 +87,13 @@ Friend Module modPublic
         Return (chieudaicu * chieudaimoi) / chieudaicot
     End Function
 
-    Public Function CreateMemoryDC(ByVal hdc As IntPtr, ByVal W As Integer, ByVal H As Integer, ByRef oldbrush As IntPtr) As IntPtr
+    Public Function CreateMemoryDC(ByVal hdc As IntPtr, ByVal W As Integer, ByVal H As Integer, ByRef oldbitmap As IntPtr) As IntPtr
         Dim newbit As IntPtr
         Dim memdc As IntPtr = API.CreateCompatibleDC(hdc)
         newbit = API.CreateCompatibleBitmap(hdc, W, H)
-        ' The caller gets the prior selection in oldbrush so it can swap it back before releasing
+        ' The caller gets the prior selection in oldbitmap so it can swap it back before releasing
         ' memdc, and deletes the bitmap that SelectObject then returns.
-        oldbrush = API.SelectObject(memdc, newbit)
+        oldbitmap = API.SelectObject(memdc, newbit)
         Return memdc
     End Function
     Public Function SupportsLayeredWindows() As Boolean
