@@ -27,67 +27,67 @@ Friend Module NativeMethods
 #End Region
 
 #Region "    Constants"
-    Public Const BorderMiddle As Short = 8
-    Public Const BorderLeft As Short = 1
-    Public Const ModeNone As Short = 0
-    Public Const BorderSecond As Short = 2
-    Public Const StateDisabled As Short = 32
-    Public Const ModeDefault As Short = 0
-    Public Const EdgeFlat As Short = 4
-    Public Const FlagTopmost As Short = 2048
-    Public Const FlagDisabled As Short = 1024
-    Public Const EdgeRaised As Short = 16
+    Public Const DT_BOTTOM As Short = 8
+    Public Const DT_CENTER As Short = 1
+    Public Const DT_LEFT As Short = 0
+    Public Const DT_RIGHT As Short = 2
+    Public Const DT_SINGLELINE As Short = 32
+    Public Const DT_TOP As Short = 0
+    Public Const DT_VCENTER As Short = 4
+    Public Const DT_NOPREFIX As Short = 2048
+    Public Const DT_CALCRECT As Short = 1024
+    Public Const DT_WORDBREAK As Short = 16
     ''' <summary>
     ''' Declared Integer because 32768 exceeds the Short maximum of 32767; the next two flags are
     ''' also too large for Short.
     ''' </summary>
-    Public Const FlagWideEdge As Integer = 32768
-    Public Const FlagNoFrame As Integer = 65536
-    Public Const FlagSolidBorder As Integer = 262144
-    Public Const FlagHidden As Short = 8192
+    Public Const DT_END_ELLIPSIS As Integer = 32768
+    Public Const DT_MODIFYSTRING As Integer = 65536
+    Public Const DT_WORD_ELLIPSIS As Integer = 262144
+    Public Const DT_EDITCONTROL As Short = 8192
     ''' <summary>
-    ''' Shares the value 2 with BorderSecond, just as ModeDefault shares 0 with ModeNone. Each
+    ''' Shares the value 2 with DT_RIGHT, just as DT_TOP shares 0 with DT_LEFT. Each
     ''' constant stands alone, so changing one leaves its twin unchanged.
     ''' </summary>
-    Public Const BorderSecondary As Short = 2
-    Public Const BorderFirst As Short = 1
-    Public Const BorderFlat As Short = 4
-    Public Const BorderBottom As Short = 8
+    Public Const BF_TOP As Short = 2
+    Public Const BF_LEFT As Short = 1
+    Public Const BF_RIGHT As Short = 4
+    Public Const BF_BOTTOM As Short = 8
     ''' <summary>
     ''' Equals 1 Or 2 Or 4 Or 8, the four single-bit border values combined.
     ''' </summary>
-    Public Const BorderAll As Short = 15
+    Public Const BF_RECT As Short = 15
     ''' <summary>
     ''' Equals 4 Or 8.
     ''' </summary>
-    Public Const BorderDiagonal As Short = 12
-    Public Const ModeThird As Short = 3
-    Public Const ModeFourth As Short = 4
-    Public Const ModeOne As Short = 1
-    Public Const FlagRaisedInner As Short = 8
-    Public Const FlagSunkenInner As Short = 2
-    Public Const FlagTenth As Short = 10
-    Public Const FlagFifth As Short = 5
-    Public Const OffsetNegativeTwenty As Short = -20
-    Public Const OffsetNegativeSixteen As Short = -16
-    Public Const FlagEighth As Short = 8
-    Public Const CodeOneTwentyEight As Short = &H80
-    Public Const ResultZero As Short = 0
-    Public Const ResultOne As Short = &H1
-    Public Const CodeOneThirtyFour As Short = &H86
-    Public Const MaxByte As Short = &HFF
-    Public Const ValueZeroA As Short = 0
+    Public Const BDR_INNER As Short = 12
+    Public Const BDR_OUTER As Short = 3
+    Public Const BDR_RAISEDINNER As Short = 4
+    Public Const BDR_RAISEDOUTER As Short = 1
+    Public Const BDR_SUNKENINNER As Short = 8
+    Public Const BDR_SUNKENOUTER As Short = 2
+    Public Const BDR_SUNKEN As Short = 10
+    Public Const BDR_RAISED As Short = 5
+    Public Const GWL_EXSTYLE As Short = -20
+    Public Const GWL_STYLE As Short = -16
+    Public Const WS_EX_TOPMOST As Short = 8
+    Public Const WS_EX_TOOLWINDOW As Short = &H80
+    Public Const ANSI_CHARSET As Short = 0
+    Public Const DEFAULT_CHARSET As Short = &H1
+    Public Const GB2312_CHARSET As Short = &H86
+    Public Const OEM_CHARSET As Short = &HFF
+    Public Const OUT_DEFAULT_PRECIS As Short = 0
 
-    Public Const ValueZeroB As Short = 0
-    Public Const ValueZeroC As Short = 0
-    Public Const ValueZeroD As Short = 0
+    Public Const CLIP_DEFAULT_PRECIS As Short = 0
+    Public Const DEFAULT_QUALITY As Short = 0
+    Public Const DEFAULT_PITCH As Short = 0
 
-    Public Const CodeFortyEight As Short = 48
-    Public Const WidthFourHundred As Short = 400
-    Public Const WidthSevenHundred As Short = 700
+    Public Const FF_MODERN As Short = 48
+    Public Const FW_NORMAL As Short = 400
+    Public Const FW_BOLD As Short = 700
 
-    Public Const CodeEightyEight As Short = 88
-    Public Const CodeNinety As Short = 90
+    Public Const LOGPIXELSX As Short = 88
+    Public Const LOGPIXELSY As Short = 90
     ''' <summary>
     ''' This raster operation ANDs source pixels into the destination, while the next one overwrites
     ''' the destination with the source.
@@ -95,9 +95,9 @@ Friend Module NativeMethods
     Public Const RasterOpSrcAnd As Integer = &H8800C6
     Public Const RasterOpSrcCopy As Integer = &HCC0020
 
-    Public Const CodeFourHundredSeventeen As Short = &H1A1
-    Public Const ModeThreeAlt As Short = 3
-    Public Const CountFive As Integer = 5
+    Public Const LB_GETITEMHEIGHT As Short = &H1A1
+    Public Const DI_NORMAL As Short = 3
+    Public Const NULL_BRUSH As Integer = 5
 #End Region
 
 #Region "    Function declarations"
