@@ -78,7 +78,7 @@ Public Class BorderButton
         lngDC = e.Graphics.GetHdc
         lngTempDC = CreateMemoryDC(lngDC, ClientSize.Width, ClientSize.Height, lngTempBmp)
         ' This copies the gradient into the memory DC so the GDI drawing lands on top of it.
-        BitBlt(lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
+        BitBlt(lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, SRCCOPY)
         Select Case mintStatus
             Case 1
                 DrawRectangle(lngTempDC, 0, 0, 23, 22, mintBorderColor, mintFillColor, False, 1)
@@ -90,9 +90,9 @@ Public Class BorderButton
                 DrawRectangle(lngTempDC, 0, 0, 23, 22, mintBorderColor, mintFillColor, False, 1)
                 DrawRectangle(lngTempDC, 22, 0, 13, 22, mintBorderColor, mintDarkFillColor, False, 1)
         End Select
-        DrawPictureEx(lngTempDC, 4, 4, 13, 13, mbmpBorder, lngXOffset * 13, lngYOffset * 13, 13, 13, 8913094)
-        DrawPictureEx(lngTempDC, 26, 10, 5, 3, mbmpArrow, 0, 0, 5, 3, 8913094)
-        BitBlt(lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
+        DrawPictureEx(lngTempDC, 4, 4, 13, 13, mbmpBorder, lngXOffset * 13, lngYOffset * 13, 13, 13, SRCAND)
+        DrawPictureEx(lngTempDC, 26, 10, 5, 3, mbmpArrow, 0, 0, 5, 3, SRCAND)
+        BitBlt(lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, SRCCOPY)
         ' Put the returned object back before DeleteDC, and delete the bitmap it replaces.
         DeleteObject(SelectObject(lngTempDC, lngTempBmp))
         DeleteDC(lngTempDC)
@@ -220,7 +220,7 @@ Public Class BorderButton
         DrawRectangle(lngTempDC, 0, 0, PictureBox1.Width, PictureBox1.Height, ColorTranslator.ToWin32(SystemColors.Control), ColorTranslator.ToWin32(SystemColors.Control), False, 1)
         For intYIndex As Integer = 0 To 2
             For intXIndex As Integer = 0 To 3
-                DrawPictureEx(lngTempDC, 8 + intXIndex * 25, 8 + intYIndex * 25, 13, 13, mbmpBorder, intXIndex * 13, intYIndex * 13, 13, 13, 8913094)
+                DrawPictureEx(lngTempDC, 8 + intXIndex * 25, 8 + intYIndex * 25, 13, 13, mbmpBorder, intXIndex * 13, intYIndex * 13, 13, 13, SRCAND)
             Next
         Next
         Dim R As RECT
@@ -229,14 +229,14 @@ Public Class BorderButton
             ' together. Cell (1, 0) gives (30, 5) to (49, 24).
             SetRect(R, 8 + mintXIndex * 25 - 3, 8 + mintYIndex * 25 - 3, 8 + mintXIndex * 25 + 13 + 3, 8 + mintYIndex * 25 + 13 + 3)
             If mblnMouseDown = True Then
-                DrawEdge(lngTempDC, R, 2, 15)
+                DrawEdge(lngTempDC, R, BDR_SUNKENOUTER, BF_RECT)
             Else
-                DrawEdge(lngTempDC, R, 4, 15)
+                DrawEdge(lngTempDC, R, BDR_RAISEDINNER, BF_RECT)
             End If
         End If
         SetRect(R, 0, 0, PictureBox1.Width, PictureBox1.Height)
-        DrawEdge(lngTempDC, R, 5, 15)
-        BitBlt(lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
+        DrawEdge(lngTempDC, R, BDR_RAISED, BF_RECT)
+        BitBlt(lngDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, lngTempDC, e.ClipRectangle.Left, e.ClipRectangle.Top, SRCCOPY)
         DeleteObject(SelectObject(lngTempDC, lngTempBmp))
         DeleteDC(lngTempDC)
         e.Graphics.ReleaseHdc(lngDC)
@@ -251,7 +251,7 @@ Public Class BorderButton
         ' Clear the old hover highlight before showing the grid.
         mintXIndex = -1
         mintYIndex = -1
-        SetWindowLong(PictureBox1.Handle.ToInt32, -20, 136)
+        SetWindowLong(PictureBox1.Handle.ToInt32, GWL_EXSTYLE, WS_EX_TOOLWINDOW Or WS_EX_TOPMOST)
         ' The grid is detached from the form so it can sit in screen coordinates outside the
         ' button, matching GetWindowRect.
         SetParent(PictureBox1.Handle.ToInt32, 0)

@@ -111,7 +111,7 @@ Public Class ColorButton
         intMem = e.Graphics.GetHdc()
         intCDC = CreateMemoryDC(intMem, Me.ClientSize.Width, Me.ClientSize.Height, intOldBitmap)
         '复制父窗体原有画面
-        BitBlt(intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, &HCC0020)
+        BitBlt(intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, SRCCOPY)
         '绘制按钮边框、填充颜色和按钮图
         With Me
             Select Case mintStatus
@@ -136,19 +136,19 @@ Public Class ColorButton
             ' other value draws no icon.
             Select Case mintButtonType
                 Case 0
-                    DrawIconEx(intCDC, 3, 1, micoBackColor.Handle.ToInt32, 16, 16, 0, 0, 3)
+                    DrawIconEx(intCDC, 3, 1, micoBackColor.Handle.ToInt32, 16, 16, 0, 0, DI_NORMAL)
                 Case 1
-                    DrawIconEx(intCDC, 3, 1, micoTextColor.Handle.ToInt32, 16, 16, 0, 0, 3)
+                    DrawIconEx(intCDC, 3, 1, micoTextColor.Handle.ToInt32, 16, 16, 0, 0, DI_NORMAL)
                 Case 2
-                    DrawIconEx(intCDC, 3, 1, micoPen.Handle.ToInt32, 16, 16, 0, 0, 3)
+                    DrawIconEx(intCDC, 3, 1, micoPen.Handle.ToInt32, 16, 16, 0, 0, DI_NORMAL)
             End Select
 
-            DrawPictureEx(intCDC, 26, 10, 5, 3, mbmpArrow, 0, 0, 5, 3, &H8800C6)
+            DrawPictureEx(intCDC, 26, 10, 5, 3, mbmpArrow, 0, 0, 5, 3, SRCAND)
 
             ' The 3 px bar of the current colour sits under the icon, across its bottom rows.
             DrawRectangle(intCDC, 3, 15, 16, 3, mintColor, mintColor, False, 1)
 
-            BitBlt(intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, &HCC0020)
+            BitBlt(intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, SRCCOPY)
 
             ' 删除缓冲画布
             DeleteObject(SelectObject(intCDC, intOldBitmap))
@@ -320,11 +320,11 @@ Public Class ColorButton
         ' 设置所用字体
         Dim hFont As IntPtr, hFontOld As IntPtr
         Dim rc As RECT
-        hFont = CreateFont(lngHeight, 0, 0, 0, 400, 0, 0, 0, 1, 0, 0, 0, 48, "宋体")
+        hFont = CreateFont(lngHeight, 0, 0, 0, FW_NORMAL, 0, 0, 0, DEFAULT_CHARSET, OUT_DEFAULT_PRECIS, CLIP_DEFAULT_PRECIS, DEFAULT_QUALITY, FF_MODERN, "宋体")
         hFontOld = SelectObject(intCDC, hFont)
         SetRect(rc, 8, 8, 146, 26)
-        SetBkMode(intCDC, 1) '设置背景为透明
-        DrawTextW(intCDC, "自定义颜色", -1, rc, &H1 Or &H20 Or &H4)
+        SetBkMode(intCDC, TRANSPARENT) '设置背景为透明
+        DrawTextW(intCDC, "自定义颜色", -1, rc, DT_CENTER Or DT_SINGLELINE Or DT_VCENTER)
 
         SelectObject(intCDC, hFontOld)
         DeleteObject(hFont)
@@ -341,26 +341,26 @@ Public Class ColorButton
             SetRect(rc, 5, 5, 149, 29)
             If mblnMouseDown Then
                 ' Sunken while the button is held, raised while hovering.
-                DrawEdge(intCDC, rc, 2, 15)
+                DrawEdge(intCDC, rc, BDR_SUNKENOUTER, BF_RECT)
             Else
-                DrawEdge(intCDC, rc, 4, 15)
+                DrawEdge(intCDC, rc, BDR_RAISEDINNER, BF_RECT)
             End If
         ElseIf mintXIndex >= 0 AndAlso mintYIndex >= 0 Then
             ' The selection frame lies 3 px outside the 12 px cell, matching the hit range used by
             ' GetColorIndex.
             SetRect(rc, 8 + mintXIndex * 18 - 3, 32 + mintYIndex * 18 - 3, 8 + mintXIndex * 18 + 12 + 3, 32 + mintYIndex * 18 + 12 + 3)
             If mblnMouseDown Then
-                DrawEdge(intCDC, rc, 2, 15)
+                DrawEdge(intCDC, rc, BDR_SUNKENOUTER, BF_RECT)
             Else
-                DrawEdge(intCDC, rc, 4, 15)
+                DrawEdge(intCDC, rc, BDR_RAISEDINNER, BF_RECT)
             End If
         End If
 
         '绘制菜单边框
         SetRect(rc, 0, 0, PictureBox1.Width, PictureBox1.Height)
-        DrawEdge(intCDC, rc, 5, 15)
+        DrawEdge(intCDC, rc, BDR_RAISED, BF_RECT)
 
-        BitBlt(intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, &HCC0020)
+        BitBlt(intMem, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, intCDC, e.ClipRectangle.Left, e.ClipRectangle.Top, SRCCOPY)
 
         ' 删除缓冲画布
         DeleteObject(SelectObject(intCDC, intOldBitmap))
@@ -378,7 +378,7 @@ Public Class ColorButton
         mblnCustomColor = False
 
         '使子窗体Top级别化
-        SetWindowLong(PictureBox1.Handle.ToInt32(), -20, &H80 Or &H8)
+        SetWindowLong(PictureBox1.Handle.ToInt32(), GWL_EXSTYLE, WS_EX_TOOLWINDOW Or WS_EX_TOPMOST)
         SetParent(PictureBox1.Handle.ToInt32(), 0) '改变窗体所属,使其在桌面上
 
         GetWindowRect(Me.Handle.ToInt32(), rc)

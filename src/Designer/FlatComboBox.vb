@@ -285,8 +285,7 @@ Public Class FlatComboBox
     '=// get height of each item in ListBox
     Private Function GetItemHeight() As Short
 
-        '// &H1A1 = LB_GETITEMHEIGHT
-        Return CShort(API.SendMessage(ListBox1.Handle.ToInt32, &H1A1, 0, 0))
+        Return CShort(API.SendMessage(ListBox1.Handle.ToInt32, API.LB_GETITEMHEIGHT, 0, 0))
 
     End Function
 
@@ -335,8 +334,8 @@ Public Class FlatComboBox
 
         End If
 
-        '=// change style of listbox (GWL_EXSTYLE, WS_EX_TOOLWINDOW Or WS_EX_TOPMOST)
-        API.SetWindowLong(ListBox1.Handle.ToInt32, -20, 136)
+        '=// change style of listbox
+        API.SetWindowLong(ListBox1.Handle.ToInt32, API.GWL_EXSTYLE, API.WS_EX_TOOLWINDOW Or API.WS_EX_TOPMOST)
 
         '=// change as non-child window
         API.SetParent(ListBox1.Handle.ToInt32, 0)
@@ -458,11 +457,11 @@ Public Class FlatComboBox
         hFont = API.CreateFont(Height, Width, Escapement, Orientation, Weight, Italic, Underline, StrikeOut, CharSet, OutPrecision, ClipPrecision, Quality, PitchAndFamily, FontName)
         hFontPrev = API.SelectObject(lhdcMemDC, hFont)
 
-        API.SetBkMode(lhdcMemDC, 1) ' // TRANSPARENT
+        API.SetBkMode(lhdcMemDC, API.TRANSPARENT)
 
         ' The text stops short of the arrow button.
         API.SetRect(lrectTextSet, 2, 1, lintBtnMinX - 1, lintBtnHeight - 1)
-        API.DrawTextW(lhdcMemDC, mstrText, -1, lrectTextSet, 36) ' // DT_SINGLELINE Or DT_VCENTER
+        API.DrawTextW(lhdcMemDC, mstrText, -1, lrectTextSet, API.DT_SINGLELINE Or API.DT_VCENTER)
 
 
         ' The old font is put back before the new one is deleted, because a GDI object should not
@@ -472,11 +471,11 @@ Public Class FlatComboBox
 
         '// draw arrow picture
         modPublic.DrawPictureEx(lhdcMemDC, ClientRectangle.Width - 10, 8, 5, 3,
-          mbmpArrow, 0, 0, 5, 3, 8913094)
+          mbmpArrow, 0, 0, 5, 3, API.SRCAND)
 
         '=// copy memory dc to form dc
         API.BitBlt(lhdcFormDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height,
-          lhdcMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
+          lhdcMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, API.SRCCOPY)
 
         '=// delete memory dc
         API.DeleteObject(API.SelectObject(lhdcMemDC, lhBmpPrev))

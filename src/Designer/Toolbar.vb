@@ -91,7 +91,7 @@ Public Class Toolbar
 
         '=// copy form dc to memory dc
         API.BitBlt(hdcMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height,
-          hdcFormDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
+          hdcFormDC, e.ClipRectangle.Left, e.ClipRectangle.Top, API.SRCCOPY)
 
         '// draw splitter bar
         For n = 1 To 4
@@ -133,7 +133,7 @@ Public Class Toolbar
 
                     ' The icon is 16x16 at 4 px from the button's left, so buttons need a width of
                     ' about 24.
-                    API.DrawIconEx(hdcMemDC, marrBound(n).Left + 4, 4, marrIcon(n).Handle.ToInt32, 16, 16, 0, 0, 3)
+                    API.DrawIconEx(hdcMemDC, marrBound(n).Left + 4, 4, marrIcon(n).Handle.ToInt32, 16, 16, 0, 0, API.DI_NORMAL)
 
                 End If
 
@@ -142,7 +142,7 @@ Public Class Toolbar
 
         '=// copy memory dc to form dc
         API.BitBlt(hdcFormDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height,
-          hdcMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, 13369376)
+          hdcMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, API.SRCCOPY)
 
         '=// Delete Memory DC
         API.DeleteObject(API.SelectObject(hdcMemDC, hBmpPrev))

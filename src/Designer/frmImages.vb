@@ -158,7 +158,7 @@ Public Class frmImages
         SelectObject(hMemDC, hLocalOldFont)
         DeleteObject(hLocalFont)
         ' 将内存DC的图片复制到目标DC
-        BitBlt(hDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, hMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, &HCC0020)
+        BitBlt(hDC, e.ClipRectangle.Left, e.ClipRectangle.Top, e.ClipRectangle.Width, e.ClipRectangle.Height, hMemDC, e.ClipRectangle.Left, e.ClipRectangle.Top, SRCCOPY)
         ' 释放内存资源
         DeleteObject(SelectObject(hMemDC, hMemOldBmp))
         DeleteDC(hMemDC)
@@ -262,7 +262,7 @@ Public Class frmImages
             If Selected Then
                 DrawRectangle(hDC, x, y, BorderWidth, BorderHeight, &HFFFFFF, &HFFFFFF, False, 1)
             End If
-            DrawPictureEx(hDC, x + i, y + i, BorderWidth - 2 * i, BorderHeight - 2 * i, bmp, 0, 0, w, h, &HCC0020)
+            DrawPictureEx(hDC, x + i, y + i, BorderWidth - 2 * i, BorderHeight - 2 * i, bmp, 0, 0, w, h, SRCCOPY)
 
             If Selected Then
                 ' 左上角
