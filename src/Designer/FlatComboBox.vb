@@ -433,28 +433,13 @@ Public Class FlatComboBox
         End Select
 
         '=// draw text of combo box
-        Dim Height As Integer = -modPublic.MulDiv(8, 96, 72)
-        ' A negative height in CreateFont asks for character height. 8 * 96 / 72 is about 10.7 px,
-        ' whatever the actual DPI.
-        Dim Width As Integer = 0
-        Dim Escapement As Integer = 0
-        Dim Orientation As Integer = 0
-        Dim Weight As Integer = 400
-        Dim Italic As Integer = 0
-        Dim Underline As Integer = 0
-        Dim StrikeOut As Integer = 0
-        Dim CharSet As Integer = 1
-        Dim OutPrecision As Integer = 0
-        Dim ClipPrecision As Integer = 0
-        Dim Quality As Integer = 0
-        Dim PitchAndFamily As Integer = 48
-
         Dim hFont As IntPtr
         Dim hFontPrev As IntPtr
         Dim lrectTextSet As API.RECT
 
-        Dim FontName As String = "Tahoma"
-        hFont = API.CreateFont(Height, Width, Escapement, Orientation, Weight, Italic, Underline, StrikeOut, CharSet, OutPrecision, ClipPrecision, Quality, PitchAndFamily, FontName)
+        ' A negative height in CreateFont asks for character height. 8 * 96 / 72 rounds to 11 px,
+        ' whatever the actual DPI.
+        hFont = API.CreateFont(-modPublic.MulDiv(8, 96, 72), 0, 0, 0, API.FW_NORMAL, 0, 0, 0, API.DEFAULT_CHARSET, API.OUT_DEFAULT_PRECIS, API.CLIP_DEFAULT_PRECIS, API.DEFAULT_QUALITY, API.FF_MODERN, "Tahoma")
         hFontPrev = API.SelectObject(lhdcMemDC, hFont)
 
         API.SetBkMode(lhdcMemDC, API.TRANSPARENT)
