@@ -263,17 +263,17 @@ Public Class Toolbar
     Private Sub ToolBar_MouseUp(sender As Object, e As MouseEventArgs) Handles MyBase.MouseUp
 
         '=// get button number, and redraw control
-        Dim mintIndex = mintClickedButton
+        Dim lintIndex = mintClickedButton
         ' The index is cleared before raising the event, so the bar is already drawn unpressed
         ' when handlers run.
         mintClickedButton = -1
         Invalidate()
 
         '=// raise click event
-        If mintIndex >= 0 Then
+        If lintIndex >= 0 Then
             ' Splitters never raise ButtonClick.
-            If Not marrSplitter(mintIndex) Then
-                RaiseEvent ButtonClick(Me, New ButtonClickEventArgs(mintIndex))
+            If Not marrSplitter(lintIndex) Then
+                RaiseEvent ButtonClick(Me, New ButtonClickEventArgs(lintIndex))
             End If
         End If
 
