@@ -51,8 +51,6 @@ Public Class frmImages
         fgr = Me.CreateGraphics()
         SZ = fgr.MeasureString("Remove", Button1.Font)
         fgr.Dispose()
-        SZ.Width = SZ.Width
-        SZ.Height = SZ.Height
         ButtonSize = New Size(SZ.Width + 30, SZ.Height + 8)
 
         ' Caption strip height is the measured text height plus 6 pixels; both painting and hit
