@@ -281,7 +281,7 @@ Public Class BorderButton
     ''' x from 5 + 25*i to 24 + 25*i. Points in the 5 px gaps, e.g. x = 27, match no column, and the
     ''' ByRef values are written only on a hit.
     ''' </summary>
-    Private Function GetBorderIndex(ByVal x As Integer, ByVal y As Integer, ByRef mintXIndex As Integer, ByRef mintYIndex As Integer) As Boolean
+    Private Function GetBorderIndex(ByVal x As Integer, ByVal y As Integer, ByRef XIndex As Integer, ByRef YIndex As Integer) As Boolean
 
         Dim intXIndex As Integer
         Dim intYIndex As Integer
@@ -298,8 +298,8 @@ Public Class BorderButton
         If intXIndex >= 4 OrElse intYIndex >= 3 Then
             GetBorderIndex = False
         Else
-            mintXIndex = intXIndex
-            mintYIndex = intYIndex
+            XIndex = intXIndex
+            YIndex = intYIndex
             GetBorderIndex = True
         End If
     End Function
