@@ -180,10 +180,10 @@ Public Class frmColumn
 		' Redraw is held off while the column is rewritten, then turned back on and refreshed
 		' once.
 		mGrid.AutoRedraw = False
-		mGrid.Column(mintCol).CellType = CType(CShort(cboCellType.SelectedIndex), CellTypeEnum)
-		mGrid.Column(mintCol).Mask = CType(CShort(cboMask.SelectedIndex), MaskEnum)
-		mGrid.Column(mintCol).Alignment = CType(CShort(cboAlign.SelectedIndex), AlignmentEnum)
-		mGrid.Column(mintCol).UserSortIndicator = CType(CShort(cboUserSortIndicator.SelectedIndex), SortIndicatorEnum)
+		mGrid.Column(mintCol).CellType = CType(cboCellType.SelectedIndex, CellTypeEnum)
+		mGrid.Column(mintCol).Mask = CType(cboMask.SelectedIndex, MaskEnum)
+		mGrid.Column(mintCol).Alignment = CType(cboAlign.SelectedIndex, AlignmentEnum)
+		mGrid.Column(mintCol).UserSortIndicator = CType(cboUserSortIndicator.SelectedIndex, SortIndicatorEnum)
 		mGrid.Column(mintCol).MaxLength = CInt(Val(txtMaxLength.Text))
 		mGrid.Column(mintCol).DecimalLength = CInt(Val(txtDecimalLength.Text))
 		mGrid.Column(mintCol).Locked = chkLocked.Checked
@@ -191,7 +191,7 @@ Public Class frmColumn
 		mGrid.Column(mintCol).FormatString = txtFormatString.Text
 		mGrid.Column(mintCol).Name = txtName.Text
 		mGrid.Cell(0, mintCol).Text = txtColTitle.Text
-		mGrid.Cell(0, mintCol).Alignment = CType(CShort(cboCellAlign.SelectedIndex), AlignmentEnum)
+		mGrid.Cell(0, mintCol).Alignment = CType(cboCellAlign.SelectedIndex, AlignmentEnum)
 		' Dropdown entries are written only when the cell type is ComboBox (index 1).
 		If cboCellType.SelectedIndex = 1 Then
 			' Lines of the multiline box are split on vbCrLf. An empty box gives one empty string,
